@@ -180,6 +180,20 @@ Public Class UrlCheckerForm
         Catch ex As Exception
         End Try
     End Sub
+    Private Sub AddResult(ByVal no As Integer, ByVal msg As String, ByVal url As String, ByVal col As Boolean)
+        Dim key As String = no.ToString + vbTab + msg
+        Dim item As ListViewItem = Me.linkTable(key)
+        If item Is Nothing Then ' 新規の検出
+            item = CType(IIf(no = 1, Me.IframeListView, Me.ScriptListView), ListView).Items.Add("1") ' 検出数
+            item.SubItems.Add(msg)
+            item.Tag = url + vbCrLf ' 検出箇所
+            Me.linkTable(key) = item
+        Else ' 検出済み
+            item.Text = (Val(item.Text) + 1).ToString
+            If InStr(vbCrLf + item.Tag, vbCrLf + url + vbCrLf) <= 0 Then item.Tag = item.Tag + url + vbCrLf
+        End If
+        If col Then item.BackColor = Color.NavajoWhite ' </script> <!--ランダム文字列32-->
+    End Sub
     Private Sub CheckUrl(ByVal surl As String)
         Dim matched As Boolean
         Dim srcMatch As Match, scriptMatch As Match, linkMatch As Match
