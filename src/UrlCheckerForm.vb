@@ -56,6 +56,7 @@ Public Class UrlCheckerForm
                 request.KeepAlive = False
                 request.Method = "LIST"
                 Dim response As FtpWebResponse = request.GetResponse
+                response.Close()
                 Me.UrlTextBox.Text = CType(Me.UrlTextBox.Text, String).TrimEnd("/"c) + "/"
             Else
                 Dim client As New WebClient
@@ -230,6 +231,7 @@ Public Class UrlCheckerForm
                             End If
                         End SyncLock
                     Loop
+                    reader.Close() : response.Close()
                     Me.Invoke(New AddNodeCallback(AddressOf Me.AddNode), surl)
                     Return
                 Else
@@ -237,6 +239,7 @@ Public Class UrlCheckerForm
                     Dim response As FtpWebResponse = request.GetResponse
                     Dim reader As New IO.StreamReader(response.GetResponseStream)
                     body = reader.ReadToEnd
+                    reader.Close() : response.Close()
                 End If
             Else ' HTTPの場合
                 Dim client As New WebClient
