@@ -100,7 +100,7 @@ Public Class UrlCheckerForm
     Private Sub CrawlThread()
         Dim url As String ' 開始URL
 
-        Me.threadCount += 1 ' マルチスレッド用カウンタ加算
+        Interlocked.Increment(Me.threadCount) ' マルチスレッド用カウンタ加算
         Try ' スレッド中エラーを拾って、途中で止まらないようにする。
             Do Until Me.searchDone
                 url = "" ' 変数空ッポ
@@ -108,23 +108,22 @@ Public Class UrlCheckerForm
                     If Me.urlQueue.Count > 0 Then
                         url = Me.urlQueue.Dequeue ' キュー取り出し
                         Me.visitedQueue.Enqueue(url) ' キュー(参照済み)にエンキュー
+                        Me.checkingCount += 1 ' チェック中加算
                     End If
                 End SyncLock
                 If url = "" Then ' キュー空ラなら待機
                     Thread.Sleep(500)
                 Else ' キューあるならチェック開始
-                    Me.checkingCount += 1 ' チェック中加算
                     Me.CheckUrl(url) ' チェック
-                    Me.checkingCount -= 1 ' チェック中減算
                     SyncLock Me.syncObject
+                        Me.checkingCount -= 1 ' チェック中減算
                         If Me.checkingCount <= 0 AndAlso Me.urlQueue.Count <= 0 Then Me.searchDone = True ' チェック中が0、かつキューに要素なし場合は完了。
                     End SyncLock
                 End If
             Loop
         Catch ex As Exception
         End Try
-        Me.threadCount -= 1 ' マルチスレッド用カウンタ減算
-        If Me.threadCount <= 0 Then Me.Invoke(New FinishCallback(AddressOf Me.FinishCrawl)) ' 終了カウントが0ならスレッド完全停止とみなす。
+        If Interlocked.Decrement(Me.threadCount) <= 0 Then Me.Invoke(New FinishCallback(AddressOf Me.FinishCrawl)) ' 終了カウントが0ならスレッド完全停止とみなす。
     End Sub
     '終了
     Private Sub FinishCrawl()
