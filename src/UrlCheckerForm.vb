@@ -27,7 +27,7 @@ Public Class UrlCheckerForm
     Dim jsRegex As New Regex("\.js$", RegexOptions.IgnoreCase Or RegexOptions.Compiled) ' *.js
     Dim scriptTailRegex As New Regex("</script>[\r\n]+<!--[a-f0-9]{32,32}-->", RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.Compiled) ' </script> <!--ランダム文字列32-->
     Dim dangerKeyword As String = My.Settings.DangerKeyword ' 危険キーワード正規表現保存
-    Dim dangerRegex As Regex = New Regex(dangerKeyword, RegexOptions.Singleline Or RegexOptions.Compiled) ' 危険キーワード正規表現
+    Dim dangerRegex As Regex = New Regex(dangerKeyword, RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.Compiled) ' 危険キーワード正規表現
     Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         If Me.searchDone = False Then ' 中止処理中
             Me.StartButton.Enabled = False ' 中止処理が長引いたときのためにボタンを再度押せないようにする。
