@@ -7,7 +7,7 @@ Public Class UrlCheckerForm
     Private Delegate Sub CrawlWorker()
     Private Delegate Sub FinishCallback()
     Private Delegate Sub AddNodeCallback(ByVal url As String)
-    Private Delegate Sub AddResultCallback(ByVal no As Integer, ByVal msg As String, ByVal url As String, ByVal col As Boolean)
+    Private Delegate Sub AddResultCallback(ByVal no As Integer, ByVal msg As String, ByVal url As String, ByVal marked As Boolean)
     Dim urlQueue As New Queue(Of String) ' キュー
     Dim visitedQueue As New Queue(Of String) ' キュー(参照済)
     Dim syncObject As New Object ' 共有オブジェクト
@@ -138,21 +138,21 @@ Public Class UrlCheckerForm
             Dim writerMain As New IO.StringWriter
             writerMain.Write("<html><body>" + Me.Text + "<p><hr>■IFRAME/SCRIPTのリンク先一覧<hr><table border=1><tr bgcolor=silver><th>検出数</th><th>リンク先URL</th><th>リンク元URL</th></tr>")
             For i As Integer = 0 To Me.IframeListView.Items.Count - 1 ' iframesのリンク先一覧
-                Dim writer2 As New IO.StringWriter
+                Dim placeWriter As New IO.StringWriter
                 For Each item As String In Split(HttpUtility.HtmlEncode(CType(Me.IframeListView.Items(i).Tag, String)), vbCrLf) ' 検出箇所
                     If item = "" Then Continue For
-                    writer2.Write("<a href=""" + item + """ target=_blank>" + item + "</a><br>")
+                    placeWriter.Write("<a href=""" + item + """ target=_blank>" + item + "</a><br>")
                 Next
-                writerMain.Write("<tr><td>" + Me.IframeListView.Items(i).Text + "</td><td>" + HttpUtility.HtmlEncode(Me.IframeListView.Items(i).SubItems(1).Text) + "</td><td>" + writer2.ToString + "</td></tr>")
+                writerMain.Write("<tr><td>" + Me.IframeListView.Items(i).Text + "</td><td>" + HttpUtility.HtmlEncode(Me.IframeListView.Items(i).SubItems(1).Text) + "</td><td>" + placeWriter.ToString + "</td></tr>")
             Next
             writerMain.Write("</table><p><hr>■SCRIPTコード一覧<hr><table border=1><tr bgcolor=silver><th>検出数</th><th>スクリプト</th><th>記述URL</th></tr>")
             For i As Integer = 0 To Me.ScriptListView.Items.Count - 1 ' スクリプト一覧
-                Dim writer2 As New IO.StringWriter
+                Dim placeWriter As New IO.StringWriter
                 For Each item As String In Split(HttpUtility.HtmlEncode(CType(Me.ScriptListView.Items(i).Tag, String)), vbCrLf) ' 検出箇所
                     If item = "" Then Continue For
-                    writer2.Write("<a href=""" + item + """ target=_blank>" + item + "</a><br>")
+                    placeWriter.Write("<a href=""" + item + """ target=_blank>" + item + "</a><br>")
                 Next
-                writerMain.Write("<tr><td" + IIf(Me.ScriptListView.Items(i).BackColor = Color.NavajoWhite, " bgcolor=orange", "") + ">" + Me.ScriptListView.Items(i).Text + "</td><td>" + HttpUtility.HtmlEncode(Me.ScriptListView.Items(i).SubItems(1).Text) + "</td><td>" + writer2.ToString + "</td></tr>")
+                writerMain.Write("<tr><td" + IIf(Me.ScriptListView.Items(i).BackColor = Color.NavajoWhite, " bgcolor=orange", "") + ">" + Me.ScriptListView.Items(i).Text + "</td><td>" + HttpUtility.HtmlEncode(Me.ScriptListView.Items(i).SubItems(1).Text) + "</td><td>" + placeWriter.ToString + "</td></tr>")
             Next
             writerMain.Write("</table></body></html>")
             My.Computer.FileSystem.WriteAllText(fileName, writerMain.ToString, False)
@@ -180,7 +180,7 @@ Public Class UrlCheckerForm
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub AddResult(ByVal no As Integer, ByVal msg As String, ByVal url As String, ByVal col As Boolean)
+    Private Sub AddResult(ByVal no As Integer, ByVal msg As String, ByVal url As String, ByVal marked As Boolean)
         Dim key As String = no.ToString + vbTab + msg
         Dim item As ListViewItem = Me.linkTable(key)
         If item Is Nothing Then ' 新規の検出
@@ -192,7 +192,7 @@ Public Class UrlCheckerForm
             item.Text = (Val(item.Text) + 1).ToString
             If InStr(vbCrLf + item.Tag, vbCrLf + url + vbCrLf) <= 0 Then item.Tag = item.Tag + url + vbCrLf
         End If
-        If col Then item.BackColor = Color.NavajoWhite ' </script> <!--ランダム文字列32-->
+        If marked Then item.BackColor = Color.NavajoWhite ' </script> <!--ランダム文字列32-->
     End Sub
     Private Sub CheckUrl(ByVal surl As String)
         Dim matched As Boolean
@@ -219,12 +219,12 @@ Public Class UrlCheckerForm
                             urlLine = New Uri(surl + Mid(lineRecord, InStrRev(lineRecord, " ") + 1).TrimEnd("/"c).TrimEnd("\"c))
                         End If
                         SyncLock Me.syncObject
-                            Dim orgURL As String = urlLine.AbsoluteUri
-                            If Me.urlQueue.Contains(orgURL) = False AndAlso Me.visitedQueue.Contains(orgURL) = False Then ' FTPディレクトリをチェック対象にする
-                                If Me.doNotFollowUpperDir = False OrElse InStr(orgURL, Me.targetDirectory) Then ' 初期アドレスより上のディレクトリはたどらない
-                                    If Me.doNotFollowRegex.Match(orgURL).Success = False Then ' 捜査対象外にマッチしない
-                                        orgURL = Regex.Replace(orgURL, "//+", "/") ' 重複する"/"を正規化
-                                        If orgURL.Length < 500 Then Me.urlQueue.Enqueue(orgURL.Replace(":/", "://")) ' ディレクトリリストをキューにエンキュー
+                            Dim entryUrl As String = urlLine.AbsoluteUri
+                            If Me.urlQueue.Contains(entryUrl) = False AndAlso Me.visitedQueue.Contains(entryUrl) = False Then ' FTPディレクトリをチェック対象にする
+                                If Me.doNotFollowUpperDir = False OrElse InStr(entryUrl, Me.targetDirectory) Then ' 初期アドレスより上のディレクトリはたどらない
+                                    If Me.doNotFollowRegex.Match(entryUrl).Success = False Then ' 捜査対象外にマッチしない
+                                        entryUrl = Regex.Replace(entryUrl, "//+", "/") ' 重複する"/"を正規化
+                                        If entryUrl.Length < 500 Then Me.urlQueue.Enqueue(entryUrl.Replace(":/", "://")) ' ディレクトリリストをキューにエンキュー
                                     End If
                                 End If
                             End If
@@ -250,9 +250,9 @@ Public Class UrlCheckerForm
             srcMatch = Me.srcRegex.Match(body)
             Do While srcMatch.Success ' IFRAME/SCRIPT SRC=を調べる。
                 Try
-                    Dim org As Uri = New Uri(surl) ' 基準となるURL
+                    Dim baseUri As Uri = New Uri(surl) ' 基準となるURL
                     Dim src As String = srcMatch.Groups(1).Value.Trim(""""c).Trim("'"c) ' SRC
-                    Dim srcUri As Uri = New Uri(org, src.Trim("`"c)) ' SRCのURI
+                    Dim srcUri As Uri = New Uri(baseUri, src.Trim("`"c)) ' SRCのURI
                     If srcUri.Scheme = "http" OrElse srcUri.Scheme = "https" Then ' HTTPまたはHTTPSならリンク先として登録
                         Me.Invoke(New AddResultCallback(AddressOf Me.AddResult), 1, srcUri.AbsoluteUri, surl, False) ' リンク先登録
                     End If
@@ -273,19 +273,19 @@ Public Class UrlCheckerForm
             linkMatch = Me.linkRegex.Match(body)
             Do While linkMatch.Success ' SRC、HREF、ACTIONを調べる。
                 Try
-                    Dim org As Uri = New Uri(surl) ' 基準となるURL
+                    Dim baseUri As Uri = New Uri(surl) ' 基準となるURL
                     Dim src As String = linkMatch.Groups(1).Value.Trim(""""c).Trim("'"c) ' SRC
-                    Dim srcUri As Uri = New Uri(org, src.Trim("`"c)) ' SRCのURI
+                    Dim srcUri As Uri = New Uri(baseUri, src.Trim("`"c)) ' SRCのURI
                     If srcUri.Scheme = "http" OrElse srcUri.Scheme = "https" Then ' HTTPまたはHTTPSなら
                         If Me.startHost = srcUri.Host Then ' チェック域内のときキューに入れる
                             SyncLock Me.syncObject
-                                Dim surl2 As String = srcUri.AbsoluteUri
-                                If InStr(surl2, "#") Then surl2 = Mid(surl2, 1, InStr(surl2, "#") - 1)
-                                If Me.urlQueue.Contains(surl2) = False AndAlso Me.visitedQueue.Contains(surl2) = False Then ' チェック済み、キュー内に存在しないURLを
-                                    If Me.doNotFollowUpperDir = False OrElse InStr(surl2, Me.targetDirectory) Then ' ディレクトリがチェック域の場合
-                                        If Me.doNotFollowRegex.Match(surl2).Success = False Then ' 捜査対象外にマッチしない
-                                            surl2 = Regex.Replace(surl2, "//+", "/") ' 重複する"/"を正規化
-                                            If surl2.Length < 500 Then Me.urlQueue.Enqueue(surl2.Replace(":/", "://")) ' キューにエンキュー
+                                Dim linkUrl As String = srcUri.AbsoluteUri
+                                If InStr(linkUrl, "#") Then linkUrl = Mid(linkUrl, 1, InStr(linkUrl, "#") - 1)
+                                If Me.urlQueue.Contains(linkUrl) = False AndAlso Me.visitedQueue.Contains(linkUrl) = False Then ' チェック済み、キュー内に存在しないURLを
+                                    If Me.doNotFollowUpperDir = False OrElse InStr(linkUrl, Me.targetDirectory) Then ' ディレクトリがチェック域の場合
+                                        If Me.doNotFollowRegex.Match(linkUrl).Success = False Then ' 捜査対象外にマッチしない
+                                            linkUrl = Regex.Replace(linkUrl, "//+", "/") ' 重複する"/"を正規化
+                                            If linkUrl.Length < 500 Then Me.urlQueue.Enqueue(linkUrl.Replace(":/", "://")) ' キューにエンキュー
                                         End If
                                     End If
                                 End If
@@ -300,14 +300,14 @@ Public Class UrlCheckerForm
         Catch ex As Exception
         End Try
     End Sub
-    Public Sub HighlightDangerousScripts(ByRef rtb As RichTextBox, ByRef text2 As String)
+    Public Sub HighlightDangerousScripts(ByRef rtb As RichTextBox, ByRef source As String)
         Try
-            text2 = text2.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
-            rtb.Text = text2
+            source = source.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)
+            rtb.Text = source
             rtb.SelectAll() : rtb.SelectionBackColor = rtb.BackColor ' 全選択して色クリア
             Dim posMin As Integer = 0
             For i As Integer = 1 To 2 ' two loop
-                Dim found As Match = CType(IIf(i = 1, Me.dangerRegex.Match(text2), Me.scriptTailRegex.Match(text2)), Match) ' 危険キーワード検索
+                Dim found As Match = CType(IIf(i = 1, Me.dangerRegex.Match(source), Me.scriptTailRegex.Match(source)), Match) ' 危険キーワード検索
                 Do While found.Success
                     rtb.SelectionStart = found.Index : rtb.SelectionLength = found.Length : rtb.SelectionBackColor = Color.Orange : posMin = found.Index
                     found = found.NextMatch()
@@ -420,33 +420,33 @@ Public Class UrlCheckerForm
         If Me.ScriptListView.SelectedItems.Count <> 1 Then Exit Sub
         Me.ListView_SelectedIndexChanged(Me.ScriptListView, Nothing)
         Me.DetailTextBox.Text = vbCrLf + Me.DetailTextBox.Text
-        Dim tg2 As String = Now.Ticks.ToString.Replace(".", "") ' TAG
-        Me.DetailTextBox.Tag = tg2
+        Dim traceTag As String = Now.Ticks.ToString.Replace(".", "") ' TAG
+        Me.DetailTextBox.Tag = traceTag
         Me.HiddenBrowser.Document.OpenNew(True)
         Me.HiddenBrowser.ObjectForScripting = New scriptingObject
         Me.HiddenBrowser.Document.Write( _
         "<html><body><script>" + _
-            "window.alert=function(){window.external.trace('alert','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "window.confirm=function(){window.external.trace('confirm','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "window.prompt=function(){window.external.trace('prompt','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "window.open=function(){window.external.trace('window.open','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "window.close=function(){window.external.trace('window.close','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.open=function(){window.external.trace('document.open','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.close=function(){window.external.trace('document.close','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.write=function(){window.external.trace('document.write','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.writeln=function(){window.external.trace('document.writeln','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.body.appendChild=function(){window.external.trace('appendChild','" + tg2 + "',arguments[0].outerHTML,arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "document.documentElement.appendChild=function(){window.external.trace('appendChild','" + tg2 + "',arguments[0].outerHTML,arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
-            "Object.prototype.eval=function(){window.external.trace('eval','" + tg2 + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "window.alert=function(){window.external.trace('alert','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "window.confirm=function(){window.external.trace('confirm','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "window.prompt=function(){window.external.trace('prompt','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "window.open=function(){window.external.trace('window.open','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "window.close=function(){window.external.trace('window.close','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.open=function(){window.external.trace('document.open','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.close=function(){window.external.trace('document.close','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.write=function(){window.external.trace('document.write','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.writeln=function(){window.external.trace('document.writeln','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.body.appendChild=function(){window.external.trace('appendChild','" + traceTag + "',arguments[0].outerHTML,arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "document.documentElement.appendChild=function(){window.external.trace('appendChild','" + traceTag + "',arguments[0].outerHTML,arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
+            "Object.prototype.eval=function(){window.external.trace('eval','" + traceTag + "',arguments[0],arguments[1],arguments[2],arguments[3],arguments[4]);return '';};" + _
             Me.ScriptListView.SelectedItems.Item(0).SubItems(1).Text.Replace("<!--", "").Replace("-->", "") + vbCrLf + "window.onload();" + _
         "</script></body></html>")
     End Sub
     Private Sub IntervalMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IntervalMenuItem.Click
         Dim str As String = InputBox("何秒の間隔をあけるか指定してください。（0秒で解除）", "インターバル(秒)の設定", Me.intervalSec.ToString)
         If str Is "" Then Exit Sub
-        Dim int As Integer = CType(Val(Trim(str)), Integer)
-        If int >= 0 Then
-            Me.intervalSec = int : My.Settings.IntervalSec = int : My.Settings.Save()
+        Dim seconds As Integer = CType(Val(Trim(str)), Integer)
+        If seconds >= 0 Then
+            Me.intervalSec = seconds : My.Settings.IntervalSec = seconds : My.Settings.Save()
         End If
         Me.SettingsMenuItem_Click(Nothing, Nothing)
     End Sub
