@@ -57,16 +57,15 @@ Public Class UrlCheckerForm
                 request.Method = "LIST"
                 Dim response As FtpWebResponse = request.GetResponse
                 response.Close()
-                Me.UrlTextBox.Text = CType(Me.UrlTextBox.Text, String).TrimEnd("/"c) + "/"
+                Me.UrlTextBox.Text = Me.UrlTextBox.Text.TrimEnd("/"c) + "/"
             Else
                 Dim client As New WebClient
                 client.Headers.Add("User-Agent: " + My.Settings.UserAgent)
                 If My.Settings.Referer <> "" Then client.Headers.Add("Referer: " + My.Settings.Referer)
-                Dim start As String = client.DownloadString(Me.UrlTextBox.Text)
+                client.DownloadString(Me.UrlTextBox.Text)
                 Try
                     Dim httpWeb As New HttpWebDown
-                    Dim torg As New Uri(Me.UrlTextBox.Text)
-                    httpWeb.DownloadString(torg.Scheme + "://" + torg.Host + ":" + torg.Port.ToString + "/GumblarCheck-notFound-" + Now.Ticks.ToString)
+                    httpWeb.DownloadString(startUri.Scheme + "://" + startUri.Host + ":" + startUri.Port.ToString + "/GumblarCheck-notFound-" + Now.Ticks.ToString)
                     If httpWeb.ResponseHeaders.Item(HttpResponseHeader.Location) <> "" Then
                         MsgBox("404ページのリダイレクトを確認しました：" + vbCrLf + "転送先：" + httpWeb.ResponseHeaders.Item(HttpResponseHeader.Location), MsgBoxStyle.Exclamation, "リダイレクト")
                     End If
@@ -164,7 +163,7 @@ Public Class UrlCheckerForm
         Me.StatusLabel.Text = url ' 現在のURLをステータスバーに表示
         Try
             Me.CountLabel.Text = Me.visitedQueue.Count.ToString + " / " + CType(Me.urlQueue.Count + Me.visitedQueue.Count, String) ' 状況
-            Me.ProgressBar.Value = CInt(Me.visitedQueue.Count / CInt(Me.urlQueue.Count + Me.visitedQueue.Count) * 100) ' プログレスバー
+            Me.ProgressBar.Value = CInt(Me.visitedQueue.Count / (Me.urlQueue.Count + Me.visitedQueue.Count) * 100) ' プログレスバー
         Catch ex As Exception
         End Try
         Try ' TreeViewに追加
@@ -380,8 +379,7 @@ Public Class UrlCheckerForm
         str = InputBox("危険スクリプトを探すための正規表現を入れてください。", "正規表現の指定", Me.dangerKeyword)
         If str <> "" Then
             Try
-                Dim newRegex As Regex = New Regex(str, RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.Compiled)
-                Me.dangerRegex = newRegex : Me.dangerKeyword = str : My.Settings.DangerKeyword = str : My.Settings.Save()
+                Me.dangerRegex = New Regex(str, RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.Compiled) : Me.dangerKeyword = str : My.Settings.DangerKeyword = str : My.Settings.Save()
             Catch ex As Exception
                 MsgBox("正規表現が誤っています。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "エラー")
             End Try
@@ -394,8 +392,7 @@ Public Class UrlCheckerForm
             If input Is "" Then Exit Sub
         End If
         Try
-            Dim newRegex As Regex = New Regex(IIf(input = "", "!!doNotFollow!!", input), RegexOptions.IgnoreCase Or RegexOptions.Compiled)
-            Me.doNotFollowRegex = newRegex : Me.doNotFollowPattern = input : My.Settings.DoNotFollowURL = input : My.Settings.Save()
+            Me.doNotFollowRegex = New Regex(IIf(input = "", "!!doNotFollow!!", input), RegexOptions.IgnoreCase Or RegexOptions.Compiled) : Me.doNotFollowPattern = input : My.Settings.DoNotFollowURL = input : My.Settings.Save()
         Catch ex As Exception
             MsgBox("正規表現が誤っています。", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "エラー")
         End Try
